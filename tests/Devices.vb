@@ -1,0 +1,69 @@
+Imports System.IO
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Each test's world: simulated devices plugged in as /dev/ttyUSB90 and up (see stubs/cp210x.c),
+''' a scratch folder holding DefaultMode.xml as the current directory, no RegDevices.xml, and the
+''' program's main form started as My.Application starts it. All of it is undone afterwards.
+''' </summary>
+Public MustInherit Class Devices
+    Implements IDisposable
+
+    Protected ReadOnly RegFile As String = FileIO.SpecialDirectories.AllUsersApplicationData + "/RegDevices.xml"
+    Protected ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+    Private ReadOnly ports As New List(Of String)
+    Private forms As New List(Of FrmSetGPIO)
+
+    Protected Sub New()
+        Directory.CreateDirectory(Folder)
+        File.WriteAllText(Path.Combine(Folder, "DefaultMode.xml"), "<NewDataSet><LORVOTRO_USB><ModeSetting>1</ModeSetting></LORVOTRO_USB></NewDataSet>")
+        Directory.SetCurrentDirectory(Folder)
+        File.Delete(RegFile)
+    End Sub
+
+    ''' <summary>Plugs in a simulated device and returns its port.</summary>
+    Protected Function Plug(ByVal product As String, ByVal serial As String, Optional ByVal latch As Integer = 15) As String
+        Dim port As String = "/dev/ttyUSB" & (90 + ports.Count)
+        Dim device As String = Path.Combine(Folder, ports.Count & ".txt")
+        File.WriteAllText(device, "product=" & product & vbLf & "serial=" & serial & vbLf & "latch=" & latch & vbLf)
+        File.Delete(port)
+        Process.Start("ln", "-s " & device & " " & port).WaitForExit()
+        ports.Add(port)
+        Return port
+    End Function
+
+    Protected Sub Unplug(ByVal port As String)
+        File.Delete(port)
+    End Sub
+
+    ''' <summary>The latch byte the device behind the port holds now.</summary>
+    Protected Function Latch(ByVal port As String) As Integer
+        Return CInt(File.ReadAllLines(Path.Combine(Folder, ports.IndexOf(port) & ".txt"))(2).Substring(6))
+    End Function
+
+    Protected Function Start() As FrmSetGPIO
+        Dim form As New FrmSetGPIO()
+        forms.Add(form)
+        form.Show()
+        Return form
+    End Function
+
+    Protected Shared Function Listed(ByVal combo As ComboBox) As String()
+        Return combo.Items.Cast(Of Object).Select(Function(item) item.ToString).ToArray()
+    End Function
+
+    ''' <summary>Calls one of the form's own handlers or routines.</summary>
+    Protected Shared Function Run(ByVal form As FrmSetGPIO, ByVal name As String, ParamArray args() As Object) As Object
+        Return GetType(FrmSetGPIO).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, args)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        forms.ForEach(Sub(form) form.Dispose())
+        ports.ForEach(AddressOf Unplug)
+        Directory.SetCurrentDirectory(Path.GetTempPath())
+        Directory.Delete(Folder, True)
+        File.Delete(RegFile)
+    End Sub
+End Class
