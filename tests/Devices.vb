@@ -5,8 +5,9 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Each test's world: simulated devices plugged in as /dev/ttyUSB90 and up (see stubs/cp210x.c),
-''' a scratch folder holding DefaultMode.xml as the current directory, no RegDevices.xml, and the
-''' program's main form started as My.Application starts it. All of it is undone afterwards.
+''' a scratch folder holding DefaultMode.xml as the current directory, no RegDevices.xml (the one
+''' the program uses, which is put back afterwards), and the program's main form started as
+''' My.Application starts it. All of it is undone afterwards.
 ''' </summary>
 Public MustInherit Class Devices
     Implements IDisposable
@@ -15,6 +16,7 @@ Public MustInherit Class Devices
     Protected ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly ports As New List(Of String)
     Private forms As New List(Of FrmSetGPIO)
+    Private ReadOnly userFile As Byte() = If(File.Exists(RegFile), File.ReadAllBytes(RegFile), Nothing)
 
     Protected Sub New()
         Directory.CreateDirectory(Folder)
@@ -65,5 +67,6 @@ Public MustInherit Class Devices
         Directory.SetCurrentDirectory(Path.GetTempPath())
         Directory.Delete(Folder, True)
         File.Delete(RegFile)
+        If userFile IsNot Nothing Then File.WriteAllBytes(RegFile, userFile)
     End Sub
 End Class
