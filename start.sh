@@ -16,11 +16,11 @@ cp "$top/stubs/USBDriverSetup/bin/Release/net48/USBDriverSetup.exe" "$bin/Custom
 plugged=() helpers=()
 cleanup() {
   rm -f "${plugged[@]}"
+  rm -rf "$devices"
   [ ${#helpers[@]} -eq 0 ] || kill "${helpers[@]}" 2>/dev/null || true
 }
 trap cleanup EXIT
-devices=${TMPDIR:-/tmp}/usbconverter-devices
-mkdir -p "$devices"
+devices=$(mktemp -d "${TMPDIR:-/tmp}/usbconverter-devices.XXXXXX")
 cp "$top"/stubs/devices/*.txt "$devices/"
 n=0
 for device in "$devices"/*.txt; do
@@ -44,5 +44,10 @@ if [ -z "${DISPLAY:-}" ]; then
   echo "display $DISPLAY"
 fi
 
+# Mono names another process after its executable, so the runtime runs as a copy named after the
+# program: that is how a second start finds the first one (Process.GetProcessesByName).
+runtime=$top/src/bin/USBConverter
+mono=$(readlink -f "$(command -v mono)")
+cmp -s "$mono" "$runtime" || cp "$mono" "$runtime"
 cd "$bin"
-MONO_HELP_VIEWER=dillo mono USBConverter.exe
+MONO_HELP_VIEWER=dillo "$runtime" USBConverter.exe
