@@ -105,6 +105,7 @@ Public Class JobTests
     <Fact>
     Public Sub DoubleClickOnTheTrayIconRestoresTheWindowCentred()
         Dim form As FrmSetGPIO = Start()
+        form.Location = Point.Empty
 
         Run(form, "nfyTrayIcon_MouseDoubleClick", form.nfyTrayIcon, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
 
