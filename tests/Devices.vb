@@ -45,6 +45,13 @@ Public MustInherit Class Devices
         Return CInt(File.ReadAllLines(Path.Combine(Folder, ports.IndexOf(port) & ".txt"))(2).Substring(6))
     End Function
 
+    ''' <summary>What RegDevices.xml holds for a device node, for example Recorded("GIC_A1", "Port").</summary>
+    Protected Function Recorded(ByVal node As String, ByVal field As String) As String
+        Dim file As New Xml.XmlDocument
+        file.Load(RegFile)
+        Return file.SelectSingleNode("RegDevice/" + node + "/" + field).InnerText
+    End Function
+
     Protected Function Start() As FrmSetGPIO
         Dim form As New FrmSetGPIO()
         forms.Add(form)

@@ -96,10 +96,8 @@ Public Class JobTests
         Run(form, "WndProc", Message.Create(form.Handle, 537, New IntPtr(32772), IntPtr.Zero))
 
         Assert.Equal({stays}, Listed(form.cmbDevice))
-        Dim file As New Xml.XmlDocument
-        file.Load(RegFile)
-        Assert.Equal("0", file.SelectSingleNode("RegDevice/GIC_B2/Port").InnerText)
-        Assert.Equal(stays, file.SelectSingleNode("RegDevice/GIC_A1/Port").InnerText)
+        Assert.Equal("0", Recorded("GIC_B2", "Port"))
+        Assert.Equal(stays, Recorded("GIC_A1", "Port"))
     End Sub
 
     <Fact>

@@ -16,12 +16,10 @@ Public Class RuleTests
         XmlEditing.XMLValue(RegFile, "GICUSB7", "/dev/ttyUSB2") = "12"
         XmlEditing.XMLValue(RegFile, "B2", "/dev/ttyUSB3") = "0"
 
-        Dim file As New Xml.XmlDocument
-        file.Load(RegFile)
-        Assert.Equal("12", file.SelectSingleNode("RegDevice/GIC_7/Mode").InnerText)
-        Assert.Equal("/dev/ttyUSB2", file.SelectSingleNode("RegDevice/GIC_7/Port").InnerText)
-        Assert.Equal("/dev/ttyUSB3", file.SelectSingleNode("RegDevice/GIC_B2/Port").InnerText)
-        Assert.Equal(2, file.DocumentElement.ChildNodes.Count)
+        Assert.Equal("12", Recorded("GIC_7", "Mode"))
+        Assert.Equal("/dev/ttyUSB2", Recorded("GIC_7", "Port"))
+        Assert.Equal("/dev/ttyUSB3", Recorded("GIC_B2", "Port"))
+        Assert.Equal(2, XmlEditing.ReadXML(RegFile).Count)
     End Sub
 
     <Fact>
@@ -90,10 +88,8 @@ Public Class RuleTests
 
         Start()
 
-        Dim file As New Xml.XmlDocument
-        file.Load(RegFile)
-        Assert.Equal("0", file.SelectSingleNode("RegDevice/GIC_9/Port").InnerText)
-        Assert.Equal(port, file.SelectSingleNode("RegDevice/GIC_A1/Port").InnerText)
+        Assert.Equal("0", Recorded("GIC_9", "Port"))
+        Assert.Equal(port, Recorded("GIC_A1", "Port"))
     End Sub
 
     <Fact>
