@@ -52,6 +52,24 @@ Public MustInherit Class Devices
         Return file.SelectSingleNode("RegDevice/" + node + "/" + field).InnerText
     End Function
 
+    ''' <summary>
+    ''' Writes an executable script that, when started, records its path and arguments; Started
+    ''' waits for that record.
+    ''' </summary>
+    Protected Sub WriteRecorder(ByVal script As String)
+        File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo ""$0"" ""$@"" > " & Path.Combine(Folder, "started") & vbLf)
+        Process.Start("chmod", "+x '" & script & "'").WaitForExit()
+    End Sub
+
+    Protected Function Started() As String
+        Dim record As String = Path.Combine(Folder, "started")
+        For wait As Integer = 1 To 50
+            If File.Exists(record) AndAlso File.ReadAllText(record).EndsWith(vbLf) Then Return File.ReadAllText(record).Trim()
+            Threading.Thread.Sleep(100)
+        Next
+        Return Nothing
+    End Function
+
     Protected Function Start() As FrmSetGPIO
         Dim form As New FrmSetGPIO()
         forms.Add(form)
@@ -63,9 +81,9 @@ Public MustInherit Class Devices
         Return combo.Items.Cast(Of Object).Select(Function(item) item.ToString).ToArray()
     End Function
 
-    ''' <summary>Calls one of the form's own handlers or routines.</summary>
-    Protected Shared Function Run(ByVal form As FrmSetGPIO, ByVal name As String, ParamArray args() As Object) As Object
-        Return GetType(FrmSetGPIO).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, args)
+    ''' <summary>Calls one of the program's own handlers or routines.</summary>
+    Protected Shared Function Run(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -7,6 +7,24 @@ Public Class JobTests
     Private Const Converter As String = "USB to Serial Converter"
 
     <Fact>
+    Public Sub StartMakesTheMainFormWithModesAndTrayIconHiddenInTheTray()
+        Dim application As Global.USBConverter.My.MyApplication = Global.USBConverter.My.MyProject.Application
+        Run(application, "OnCreateMainForm")
+        Dim mainForm As Object = application.GetType().GetProperty("MainForm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(application)
+        Assert.IsType(Of FrmSetGPIO)(mainForm)
+        mainForm.Dispose()
+
+        Dim form As FrmSetGPIO = Start()
+
+        Dim modes As String() = {"RS485 2 wire", "RS422 4 wire", "RS232"}
+        Assert.Equal(modes, form.cmbGPIO.Items.Cast(Of Object).Select(Function(mode) mode.ToString))
+        Assert.Equal(modes, form.TScmbGPIO.Items.Cast(Of Object).Select(Function(mode) mode.ToString))
+        Assert.NotNull(form.nfyTrayIcon.Icon)
+        Assert.Equal("USB to Serial Converter Software Running", form.nfyTrayIcon.BalloonTipText)
+        Assert.False(form.Visible)
+    End Sub
+
+    <Fact>
     Public Sub ScanRestoresStoredModesRecordsNewConvertersAndSkipsOtherPorts()
         Dim known As String = Plug(Converter, "K100")
         Dim fresh As String = Plug("USB Serial Port", "GICUSB200")
@@ -124,6 +142,46 @@ Public Class JobTests
 
         Assert.False(form.IsDisposed)
         Assert.False(form.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub HelpContentsOpensTheHelpFileBesideTheProgram()
+        Dim form As FrmSetGPIO = Start()
+        Dim viewer As String = Path.Combine(Folder, "viewer")
+        WriteRecorder(viewer)
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+
+        Run(form, "AboutToolStripMenuItem_Click", form.AboutToolStripMenuItem, EventArgs.Empty)
+
+        Assert.Equal(viewer + " " + Path.Combine(Application.StartupPath, "USBConverter.htm"), Started())
+    End Sub
+
+    <Fact>
+    Public Sub InstallUSBDriversShowsTheNoticeThenStartsTheInstaller()
+        Dim form As FrmSetGPIO = Start()
+        Dim driverFolder As String = Path.Combine(Application.StartupPath, "Custom USB Driver")
+        Assert.False(Directory.Exists(driverFolder))
+        Directory.CreateDirectory(driverFolder)
+        Dim notices As New List(Of String)
+        Dim closer As New Timer With {.Interval = 100}
+        AddHandler closer.Tick, Sub()
+                                    For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(open) open.GetType.Name = "MessageBoxForm").ToList()
+                                        notices.Add(box.Text)
+                                        box.Close()
+                                    Next
+                                End Sub
+        Try
+            WriteRecorder(Path.Combine(driverFolder, "USBDriverSetup.exe"))
+            closer.Start()
+
+            Run(form, "DriverForV60ToolStripMenuItem_Click", form.DriverForV60ToolStripMenuItem, EventArgs.Empty)
+
+            Assert.Equal({form.ResrcF.GetString("resDeviceProductString")}, notices)
+            Assert.Equal(Path.Combine(driverFolder, "USBDriverSetup.exe"), Started())
+        Finally
+            closer.Dispose()
+            Directory.Delete(driverFolder, True)
+        End Try
     End Sub
 
     <Fact>
