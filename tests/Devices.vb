@@ -15,7 +15,7 @@ Public MustInherit Class Devices
     Protected ReadOnly RegFile As String = FileIO.SpecialDirectories.AllUsersApplicationData + "/RegDevices.xml"
     Protected ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly ports As New List(Of String)
-    Private forms As New List(Of FrmSetGPIO)
+    Private ReadOnly forms As New List(Of FrmSetGPIO)
     Private ReadOnly userFile As Byte() = If(File.Exists(RegFile), File.ReadAllBytes(RegFile), Nothing)
 
     Protected Sub New()
@@ -77,8 +77,8 @@ Public MustInherit Class Devices
         Return form
     End Function
 
-    Protected Shared Function Listed(ByVal combo As ComboBox) As String()
-        Return combo.Items.Cast(Of Object).Select(Function(item) item.ToString).ToArray()
+    Protected Shared Function Listed(ByVal items As ComboBox.ObjectCollection) As String()
+        Return items.Cast(Of Object).Select(Function(item) item.ToString).ToArray()
     End Function
 
     ''' <summary>Calls one of the program's own handlers or routines.</summary>

@@ -17,8 +17,8 @@ Public Class JobTests
         Dim form As FrmSetGPIO = Start()
 
         Dim modes As String() = {"RS485 2 wire", "RS422 4 wire", "RS232"}
-        Assert.Equal(modes, form.cmbGPIO.Items.Cast(Of Object).Select(Function(mode) mode.ToString))
-        Assert.Equal(modes, form.TScmbGPIO.Items.Cast(Of Object).Select(Function(mode) mode.ToString))
+        Assert.Equal(modes, Listed(form.cmbGPIO.Items))
+        Assert.Equal(modes, Listed(form.TScmbGPIO.Items))
         Assert.NotNull(form.nfyTrayIcon.Icon)
         Assert.Equal("USB to Serial Converter Software Running", form.nfyTrayIcon.BalloonTipText)
         Assert.False(form.Visible)
@@ -37,8 +37,8 @@ Public Class JobTests
         Assert.Equal(3, Latch(fresh))
         Assert.Equal(15, Latch(other))
         Assert.Equal("0", XmlEditing.XMLValue(RegFile, "GICUSB200", fresh))
-        Assert.Equal({fresh, known}, Listed(form.cmbDevice).OrderByDescending(Function(port) port = fresh))
-        Assert.Equal(Listed(form.cmbDevice), form.TScmbDevice.Items.Cast(Of Object).Select(Function(item) item.ToString))
+        Assert.Equal({fresh, known}, Listed(form.cmbDevice.Items).OrderByDescending(Function(port) port = fresh))
+        Assert.Equal(Listed(form.cmbDevice.Items), Listed(form.TScmbDevice.Items))
     End Sub
 
     <Fact>
@@ -48,7 +48,7 @@ Public Class JobTests
         XmlEditing.XMLValue(RegFile, "GICUSB42", port) = "12"
         Dim form As FrmSetGPIO = Start()
 
-        form.TScmbDevice.SelectedIndex = Listed(form.cmbDevice).ToList.IndexOf(port)
+        form.TScmbDevice.SelectedIndex = Listed(form.cmbDevice.Items).ToList.IndexOf(port)
 
         Assert.Equal(port, form.cmbDevice.Text)
         Assert.Equal("42", form.lblSerialNum.Text)
@@ -113,7 +113,7 @@ Public Class JobTests
         Unplug(leaves)
         Run(form, "WndProc", Message.Create(form.Handle, 537, New IntPtr(32772), IntPtr.Zero))
 
-        Assert.Equal({stays}, Listed(form.cmbDevice))
+        Assert.Equal({stays}, Listed(form.cmbDevice.Items))
         Assert.Equal("0", Recorded("GIC_B2", "Port"))
         Assert.Equal(stays, Recorded("GIC_A1", "Port"))
     End Sub

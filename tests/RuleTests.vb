@@ -52,7 +52,7 @@ Public Class RuleTests
         Dim other As Integer = CP210x_APIs.CreateFile("\\.\" + held, -1073741824, 0, IntPtr.Zero, 3, 128, IntPtr.Zero)
         Try
             Run(form, "btnrefresh_Click", form.btnrefresh, EventArgs.Empty)
-            Assert.Equal({free, held}, Listed(form.cmbDevice))
+            Assert.Equal({free, held}, Listed(form.cmbDevice.Items))
 
             form.cmbDevice.SelectedIndex = 1
 
@@ -109,7 +109,7 @@ Public Class RuleTests
 
         Dim form As FrmSetGPIO = Start()
 
-        Assert.Empty(Listed(form.cmbDevice))
+        Assert.Empty(Listed(form.cmbDevice.Items))
         Assert.Equal(form.ResrcF.GetString("resNoConverterFound"), form.lblErrorMessage.Text)
     End Sub
 End Class
