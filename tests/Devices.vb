@@ -12,6 +12,8 @@ Imports System.Reflection
 Public MustInherit Class Devices
     Implements IDisposable
 
+    ''' <summary>The product string that makes a device a converter (resConverterString).</summary>
+    Protected Const Converter As String = "USB to Serial Converter"
     Protected ReadOnly RegFile As String = FileIO.SpecialDirectories.AllUsersApplicationData + "/RegDevices.xml"
     Protected ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly ports As New List(Of String)

@@ -4,8 +4,6 @@ Imports System.IO
 Public Class JobTests
     Inherits Devices
 
-    Private Const Converter As String = "USB to Serial Converter"
-
     <Fact>
     Public Sub StartMakesTheMainFormWithModesAndTrayIconHiddenInTheTray()
         Dim application As Global.USBConverter.My.MyApplication = Global.USBConverter.My.MyProject.Application

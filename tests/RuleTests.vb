@@ -4,8 +4,6 @@ Imports System.IO
 Public Class RuleTests
     Inherits Devices
 
-    Private Const Converter As String = "USB to Serial Converter"
-
     <Fact>
     Public Sub XMLValueWritesANewFileThenUpdatesAndAppendsDevices()
         Assert.Null(XmlEditing.XMLValue(RegFile, "GICUSB7", "/dev/ttyUSB1"))
