@@ -37,7 +37,7 @@ if [ -z "${DISPLAY:-}" ]; then
   helpers+=($!)
   export DISPLAY=:$d
   until xdotool getdisplaygeometry >/dev/null 2>&1; do sleep 0.2; done
-  evilwm >/dev/null 2>&1 &
+  evilwm -fn fixed >/dev/null 2>&1 &
   helpers+=($!)
   trayer --edge top --align right --widthtype pixel --width 48 --height 24 >/dev/null 2>&1 &
   helpers+=($!)
