@@ -188,13 +188,13 @@ Module CP210x_APIs
     Public Declare Function CP210x_SetProductString Lib "CP210xManufacturing.dll" Alias _
 "CP210x_SetProductString" _
 (ByVal cyHandle As Integer, _
- ByRef lpProduct() As Byte, _
+ ByVal lpProduct() As Byte, _
  ByVal bLength As Integer) As Short
 
     Public Declare Function CP210x_SetSerialNumber Lib "CP210xManufacturing.dll" Alias _
 "CP210x_SetSerialNumber" _
 (ByVal cyHandle As Integer, _
- ByRef lpSerialNumber() As Byte, _
+ ByVal lpSerialNumber() As Byte, _
  ByVal bLength As Integer) As Short
 
     Public Declare Function CP210x_SetSelfPower Lib "CP210xManufacturing.dll" Alias _
@@ -299,7 +299,7 @@ Module CP210x_APIs
     Public Declare Function CP210xRT_GetDeviceInterfaceString Lib "CP210xRuntime.dll" Alias _
 "CP210xRT_GetDeviceInterfaceString" _
 (ByVal cyHandle As Integer, _
- ByRef lpInterfaceString() As Char, _
+ <Runtime.InteropServices.Out()> ByVal lpInterfaceString() As Char, _
  ByRef lpbLength As Integer, _
  ByVal bConvertToASCII As Boolean) As Short
 

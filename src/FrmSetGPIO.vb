@@ -150,7 +150,6 @@ Public Class FrmSetGPIO
                                             btmGPIOSet = 0
                                         End If
                                         CP210x_APIs.CP210xRT_WriteLatch(CP210x_APIs.hUSBDevice, 12, btmGPIOSet)
-                                        CP210x_APIs.CP210x_Close(CP210x_APIs.hUSBDevice)                                             'close the device
                                         XmlEditing.XMLValue(My.Computer.FileSystem.SpecialDirectories.AllUsersApplicationData + "\RegDevices.xml", ProductString, strgCommPort) = CStr(btmGPIOSet)
                                         Debug.Print(Now.ToString + ResrcF.GetString("resModeRead", objculture))
                                     End If
@@ -799,17 +798,16 @@ Public Class FrmSetGPIO
 
 
     ''' <summary>
-    ''' Reads DefaultMode.xml from the current directory, not the application-data folder used for
-    ''' RegDevices.xml, so the result depends on where the program is started. The first column of
-    ''' the last row wins. Values of 3 or more give -1, and so does any failure such as a missing
-    ''' file or table. Negative values pass through unchanged.
+    ''' Reads DefaultMode.xml from the program's folder, not the application-data folder used for
+    ''' RegDevices.xml. The first column of the last row wins. Values of 3 or more give -1, and so
+    ''' does any failure such as a missing file or table. Negative values pass through unchanged.
     ''' </summary>
     Private Function ReadXMLData() As Integer
         Try
             Dim strXMLFilePath As String = ""
             Dim dsSource As New DataSet
 
-            strXMLFilePath = Directory.GetCurrentDirectory() + "\DefaultMode.xml"
+            strXMLFilePath = Application.StartupPath + "\DefaultMode.xml"
             dsSource.ReadXml(strXMLFilePath)
 
             Dim dtbSource As DataTable
@@ -833,14 +831,14 @@ Public Class FrmSetGPIO
 
     ''' <summary>
     ''' Changes ModeSetting in every row and rewrites the file. When the file or table is missing,
-    ''' the exception is swallowed, nothing is written, and the next ReadXMLData returns -1.
+    ''' the error is shown, nothing is written, and the next ReadXMLData returns -1.
     ''' </summary>
     Private Sub WriteXMLData(ByVal selectedIndex As Integer)
         Try
             Dim strXMLFilePath As String = ""
             Dim dsSource As New DataSet
 
-            strXMLFilePath = Directory.GetCurrentDirectory() + "\DefaultMode.xml"
+            strXMLFilePath = Application.StartupPath + "\DefaultMode.xml"
             dsSource.ReadXml(strXMLFilePath)
             Dim dtbSource As DataTable
             dtbSource = dsSource.Tables("LORVOTRO_USB")
@@ -850,7 +848,7 @@ Public Class FrmSetGPIO
             dsSource.WriteXml(strXMLFilePath)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, ResrcF.GetString("resMainFrmtitle", objculture) + My.Application.Info.Version.Major.ToString + "." + My.Application.Info.Version.Minor.ToString)
 
         End Try
     End Sub

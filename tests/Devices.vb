@@ -5,9 +5,9 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Each test's world: simulated devices plugged in as /dev/ttyUSB90 and up (see stubs/cp210x.c),
-''' a scratch folder holding DefaultMode.xml as the current directory, no RegDevices.xml (the one
-''' the program uses, which is put back afterwards), and the program's main form started as
-''' My.Application starts it. All of it is undone afterwards.
+''' DefaultMode.xml beside the program, a scratch folder as the current directory, no
+''' RegDevices.xml (the one the program uses, which is put back afterwards), and the program's main
+''' form started as My.Application starts it. All of it is undone afterwards.
 ''' </summary>
 Public MustInherit Class Devices
     Implements IDisposable
@@ -16,13 +16,14 @@ Public MustInherit Class Devices
     Protected Const Converter As String = "USB to Serial Converter"
     Protected ReadOnly RegFile As String = FileIO.SpecialDirectories.AllUsersApplicationData + "/RegDevices.xml"
     Protected ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+    Protected ReadOnly DefaultModeFile As String = Path.Combine(Application.StartupPath, "DefaultMode.xml")
     Private ReadOnly ports As New List(Of String)
     Private ReadOnly forms As New List(Of FrmSetGPIO)
     Private ReadOnly userFile As Byte() = If(File.Exists(RegFile), File.ReadAllBytes(RegFile), Nothing)
 
     Protected Sub New()
         Directory.CreateDirectory(Folder)
-        File.WriteAllText(Path.Combine(Folder, "DefaultMode.xml"), "<NewDataSet><LORVOTRO_USB><ModeSetting>1</ModeSetting></LORVOTRO_USB></NewDataSet>")
+        File.WriteAllText(DefaultModeFile, "<NewDataSet><LORVOTRO_USB><ModeSetting>1</ModeSetting></LORVOTRO_USB></NewDataSet>")
         Directory.SetCurrentDirectory(Folder)
         File.Delete(RegFile)
     End Sub
@@ -93,6 +94,7 @@ Public MustInherit Class Devices
         ports.ForEach(AddressOf Unplug)
         Directory.SetCurrentDirectory(Path.GetTempPath())
         Directory.Delete(Folder, True)
+        File.Delete(DefaultModeFile)
         File.Delete(RegFile)
         If userFile IsNot Nothing Then File.WriteAllBytes(RegFile, userFile)
     End Sub

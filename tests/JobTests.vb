@@ -93,7 +93,7 @@ Public Class JobTests
 
         Assert.True(form.RS232ToolStripMenuItem.Checked)
         Assert.False(form.RS4852WireToolStripMenuItem.Checked)
-        Assert.Contains("<ModeSetting>0</ModeSetting>", File.ReadAllText(Path.Combine(Folder, "DefaultMode.xml")))
+        Assert.Contains("<ModeSetting>0</ModeSetting>", File.ReadAllText(DefaultModeFile))
         Assert.Equal(2, form.cmbGPIO.SelectedIndex)
         Assert.Equal(2, form.TScmbGPIO.SelectedIndex)
 

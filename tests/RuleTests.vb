@@ -92,7 +92,7 @@ Public Class RuleTests
 
     <Fact>
     Public Sub WithoutDefaultModeXmlANewConverterGetsRS485()
-        File.Delete(Path.Combine(Folder, "DefaultMode.xml"))
+        File.Delete(DefaultModeFile)
         Dim port As String = Plug(Converter, "A1")
 
         Dim form As FrmSetGPIO = Start()
