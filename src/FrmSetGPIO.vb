@@ -99,16 +99,16 @@ Public Class FrmSetGPIO
             If ComPortList.Count > 0 Then                                                        'If number of com port in the list is more than 0
                 ' A nonzero return from the device count call skips the scan entirely and leaves
                 ' both device lists empty, with no message.
-                If CP210x_APIs.CP210x_GetNumDevices(imNumOfDEvices) = 0 Then
+                If CP210x_APIs.CP210x_GetNumDevices(imNumOfDEvices) = CP210x_APIs.CP210x_SUCCESS Then
                     For Each CommPorts As String In ComPortList                                 'for each com port
                         strgCommPort = CommPorts
                         ' Share mode 0 asks for exclusive access, so the open returns -1 while
                         ' another program holds the port. Such a port is left out of the free list
                         ' and can only show up as a busy port taken from the XML file. The other
                         ' arguments ask for read and write access to an existing device.
-                        CP210x_APIs.hUSBDevice = CP210x_APIs.CreateFile("\\.\" + CommPorts, -1073741824, 0, IntPtr.Zero, 3, 128, IntPtr.Zero) 'Get the handle to the devices
+                        CP210x_APIs.hUSBDevice = CP210x_APIs.CreateFile("\\.\" + CommPorts, CP210x_APIs.GENERIC_READ Or CP210x_APIs.GENERIC_WRITE, 0, IntPtr.Zero, CP210x_APIs.OPEN_EXISTING, CP210x_APIs.FILE_ATTRIBUTE_NORMAL, IntPtr.Zero) 'Get the handle to the devices
                         If (CP210x_APIs.hUSBDevice <> -1) Then                          'if handle is valid 
-                            If (CP210x_APIs.CP210xRT_GetDeviceProductString(CP210x_APIs.hUSBDevice, CP210x_APIs.CP21x_PRODUCT_STRING, imStringLength, True) = 0) Then 'Get the product string from the converter
+                            If (CP210x_APIs.CP210xRT_GetDeviceProductString(CP210x_APIs.hUSBDevice, CP210x_APIs.CP21x_PRODUCT_STRING, imStringLength, True) = CP210x_APIs.CP210x_SUCCESS) Then 'Get the product string from the converter
                                 ' The product string must be cut here, before the serial-number
                                 ' call below overwrites imStringLength with the serial's length.
                                 Dim ProductString As String = CP210x_APIs.CP21x_PRODUCT_STRING.Substring(0, imStringLength)
@@ -138,16 +138,16 @@ Public Class FrmSetGPIO
                                         ' value falls to RS485 and checks its menu item, including
                                         ' the -1 that ReadXMLData returns on failure.
                                         If imDefaultMode = RS232_MODE Then
-                                            btmGPIOSet = 12
+                                            btmGPIOSet = CP210x_APIs.SET_RS232
                                         ElseIf imDefaultMode = RS485_MODE Then
-                                            btmGPIOSet = 0
+                                            btmGPIOSet = CP210x_APIs.SET_RS485
                                         ElseIf imDefaultMode = RS422_MODE Then
-                                            btmGPIOSet = 8
+                                            btmGPIOSet = CP210x_APIs.SET_RS422
                                         Else
                                             RS4852WireToolStripMenuItem.Checked = True
                                             RS232ToolStripMenuItem.Checked = False
                                             RS4224WireToolStripMenuItem.Checked = False
-                                            btmGPIOSet = 0
+                                            btmGPIOSet = CP210x_APIs.SET_RS485
                                         End If
                                         CP210x_APIs.CP210xRT_WriteLatch(CP210x_APIs.hUSBDevice, 12, btmGPIOSet)
                                         XmlEditing.XMLValue(My.Computer.FileSystem.SpecialDirectories.AllUsersApplicationData + "\RegDevices.xml", ProductString, strgCommPort) = CStr(btmGPIOSet)
@@ -190,11 +190,11 @@ Public Class FrmSetGPIO
                                                                                                 '1. High+High=Not possible so we reached at conclusion that its RS232 mode
                                                                                                 '2. Low+High=RS422 and High signal of RS232 is not required in RS422 so we will display RS2222 mode
                                                                                                 '3. Low+Low=This will in RS485 mode and high signal of RS232 is not requirec in RS485 mode
-            If btmValue = 0 Then
+            If btmValue = CP210x_APIs.SET_RS485 Then
                 btmValue = 0
-            ElseIf btmValue = 8 Then
+            ElseIf btmValue = CP210x_APIs.SET_RS422 Then
                 btmValue = 1
-            ElseIf btmValue = 12 Then
+            ElseIf btmValue = CP210x_APIs.SET_RS232 Then
                 btmValue = 2
             End If
             ' Setting the index raises the mode combos' SelectedIndexChanged, which turns Apply
@@ -405,9 +405,9 @@ Public Class FrmSetGPIO
             Me.Text = ResrcF.GetString("resDeviceProductString", objculture)
             ' The order of these three entries fixes the combo indices 0, 1 and 2 that SetValue
             ' maps onto. The byte given to each is the latch value written to the device.
-            lmPortSettings.Add(New PortSettings(ResrcF.GetString("res485Mode", objculture), 0))
-            lmPortSettings.Add(New PortSettings(ResrcF.GetString("res422Mode", objculture), 8))
-            lmPortSettings.Add(New PortSettings(ResrcF.GetString("res232Mode", objculture), 12))
+            lmPortSettings.Add(New PortSettings(ResrcF.GetString("res485Mode", objculture), CP210x_APIs.SET_RS485))
+            lmPortSettings.Add(New PortSettings(ResrcF.GetString("res422Mode", objculture), CP210x_APIs.SET_RS422))
+            lmPortSettings.Add(New PortSettings(ResrcF.GetString("res232Mode", objculture), CP210x_APIs.SET_RS232))
             nfyTrayIcon.Visible = True                                                              'Making the tray icon and popp up visible
             nfyTrayIcon.Icon = ResrcF.GetObject("USB_Converter", objculture)
             nfyTrayIcon.BalloonTipTitle = ResrcF.GetString("resDeviceProductString", objculture)
@@ -488,7 +488,7 @@ Public Class FrmSetGPIO
             ' The port is opened only to test whether another program holds it. If it opens, the
             ' label is green and the mode combo enabled; if not, the label is orange and the mode
             ' from the file is shown read-only. The handle is closed below in both cases.
-            CP210x_APIs.hUSBDevice = CP210x_APIs.CreateFile("\\.\" + cmbDevice.Text, -1073741824, 0, IntPtr.Zero, 3, 128, IntPtr.Zero)
+            CP210x_APIs.hUSBDevice = CP210x_APIs.CreateFile("\\.\" + cmbDevice.Text, CP210x_APIs.GENERIC_READ Or CP210x_APIs.GENERIC_WRITE, 0, IntPtr.Zero, CP210x_APIs.OPEN_EXISTING, CP210x_APIs.FILE_ATTRIBUTE_NORMAL, IntPtr.Zero)
             If CP210x_APIs.hUSBDevice <> -1 Then
                 lblReadfrmfile.BackColor = Color.Green
                 lblErrorMessage.Text = cmbDevice.Text + " " + ResrcF.GetString("resActivePort", objculture)
@@ -585,7 +585,7 @@ Public Class FrmSetGPIO
                 Else
                     strmSelectedDevice = CType(TScmbDevice.SelectedItem, PortData).Value                                'Get the serial number of the selected device
                 End If
-                CP210x_APIs.hUSBDevice = CP210x_APIs.CreateFile("\\.\" + cmbDevice.Text, -1073741824, 0, IntPtr.Zero, 3, 128, IntPtr.Zero)
+                CP210x_APIs.hUSBDevice = CP210x_APIs.CreateFile("\\.\" + cmbDevice.Text, CP210x_APIs.GENERIC_READ Or CP210x_APIs.GENERIC_WRITE, 0, IntPtr.Zero, CP210x_APIs.OPEN_EXISTING, CP210x_APIs.FILE_ATTRIBUTE_NORMAL, IntPtr.Zero)
                 ' The open is exclusive (share mode 0), so for a port held by another program the
                 ' message below is shown and neither the device nor the file is written.
                 If CP210x_APIs.hUSBDevice <> -1 Then                                                                                        'Open the device in shared mode
@@ -760,8 +760,8 @@ Public Class FrmSetGPIO
                 WriteXMLData(RS232_MODE)
                 RS4852WireToolStripMenuItem.Checked = False
                 RS4224WireToolStripMenuItem.Checked = False
-                ' 12 is the RS232 latch value; SetValue turns it into combo index 2.
-                SetValue(12, True)
+                ' SET_RS232 is the RS232 latch value, 12; SetValue turns it into combo index 2.
+                SetValue(CP210x_APIs.SET_RS232, True)
             End If
         End If
     End Sub
@@ -775,7 +775,7 @@ Public Class FrmSetGPIO
                 WriteXMLData(RS485_MODE)
                 RS4224WireToolStripMenuItem.Checked = False
                 RS232ToolStripMenuItem.Checked = False
-                SetValue(0, True)
+                SetValue(CP210x_APIs.SET_RS485, True)
             End If
         End If
     End Sub
@@ -791,7 +791,7 @@ Public Class FrmSetGPIO
                 WriteXMLData(RS422_MODE)
                 RS4852WireToolStripMenuItem.Checked = False
                 RS232ToolStripMenuItem.Checked = False
-                SetValue(8, True)
+                SetValue(CP210x_APIs.SET_RS422, True)
             End If
         End If
     End Sub
