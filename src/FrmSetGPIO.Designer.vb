@@ -52,13 +52,13 @@ Partial Class FrmSetGPIO
         Me.InstallUSBDriversToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.DriverForV60ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.DriverForSoftwareV70AndAboveToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DefaultModeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.RS232ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.RS4852WireToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.RS4224WireToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.HelpToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ContentsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AboutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.AboutToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.lblReadfrmfile = New System.Windows.Forms.Label()
         Me.lblErrorMessage = New System.Windows.Forms.Label()
         Me.btnrefresh = New System.Windows.Forms.Button()
@@ -254,7 +254,7 @@ Partial Class FrmSetGPIO
         'mnuOptionsStrip
         '
         Me.mnuOptionsStrip.BackColor = System.Drawing.SystemColors.ActiveBorder
-        Me.mnuOptionsStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OptionsToolStripMenuItem, Me.InstallUSBDriversToolStripMenuItem, Me.ToolStripMenuItem1, Me.HelpToolStripMenuItem})
+        Me.mnuOptionsStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OptionsToolStripMenuItem, Me.InstallUSBDriversToolStripMenuItem, Me.DefaultModeToolStripMenuItem, Me.HelpToolStripMenuItem})
         Me.mnuOptionsStrip.Location = New System.Drawing.Point(0, 0)
         Me.mnuOptionsStrip.Name = "mnuOptionsStrip"
         Me.mnuOptionsStrip.Size = New System.Drawing.Size(403, 24)
@@ -293,12 +293,12 @@ Partial Class FrmSetGPIO
         Me.DriverForSoftwareV70AndAboveToolStripMenuItem.Size = New System.Drawing.Size(276, 22)
         Me.DriverForSoftwareV70AndAboveToolStripMenuItem.Text = "Driver for Product Rev R005 and above"
         '
-        'ToolStripMenuItem1
+        'DefaultModeToolStripMenuItem
         '
-        Me.ToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RS232ToolStripMenuItem, Me.RS4852WireToolStripMenuItem, Me.RS4224WireToolStripMenuItem})
-        Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
-        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(91, 20)
-        Me.ToolStripMenuItem1.Text = "Default Mode"
+        Me.DefaultModeToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RS232ToolStripMenuItem, Me.RS4852WireToolStripMenuItem, Me.RS4224WireToolStripMenuItem})
+        Me.DefaultModeToolStripMenuItem.Name = "DefaultModeToolStripMenuItem"
+        Me.DefaultModeToolStripMenuItem.Size = New System.Drawing.Size(91, 20)
+        Me.DefaultModeToolStripMenuItem.Text = "Default Mode"
         '
         'RS232ToolStripMenuItem
         '
@@ -320,23 +320,23 @@ Partial Class FrmSetGPIO
         '
         'HelpToolStripMenuItem
         '
-        Me.HelpToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AboutToolStripMenuItem, Me.AboutToolStripMenuItem1})
+        Me.HelpToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ContentsToolStripMenuItem, Me.AboutToolStripMenuItem})
         Me.HelpToolStripMenuItem.Font = New System.Drawing.Font("Tahoma", 8.25!)
         Me.HelpToolStripMenuItem.Name = "HelpToolStripMenuItem"
         Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(40, 20)
         Me.HelpToolStripMenuItem.Text = "&Help"
         '
+        'ContentsToolStripMenuItem
+        '
+        Me.ContentsToolStripMenuItem.Name = "ContentsToolStripMenuItem"
+        Me.ContentsToolStripMenuItem.Size = New System.Drawing.Size(118, 22)
+        Me.ContentsToolStripMenuItem.Text = "&Contents"
+        '
         'AboutToolStripMenuItem
         '
         Me.AboutToolStripMenuItem.Name = "AboutToolStripMenuItem"
         Me.AboutToolStripMenuItem.Size = New System.Drawing.Size(118, 22)
-        Me.AboutToolStripMenuItem.Text = "&Contents"
-        '
-        'AboutToolStripMenuItem1
-        '
-        Me.AboutToolStripMenuItem1.Name = "AboutToolStripMenuItem1"
-        Me.AboutToolStripMenuItem1.Size = New System.Drawing.Size(118, 22)
-        Me.AboutToolStripMenuItem1.Text = "&About"
+        Me.AboutToolStripMenuItem.Text = "&About"
         '
         'lblReadfrmfile
         '
@@ -424,8 +424,8 @@ Partial Class FrmSetGPIO
     Friend WithEvents ApplySaveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents InstallUSBDriversToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContentsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents AboutToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsDevSerNo As System.Windows.Forms.ToolStripTextBox
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents TSlblDevSerNo As System.Windows.Forms.ToolStripMenuItem
@@ -434,7 +434,7 @@ Partial Class FrmSetGPIO
     Friend WithEvents btnrefresh As System.Windows.Forms.Button
     Friend WithEvents DriverForV60ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DriverForSoftwareV70AndAboveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DefaultModeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents RS232ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents RS4852WireToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents RS4224WireToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -684,13 +684,13 @@ Public Class FrmSetGPIO
         btnApply_Click(sender, e)
     End Sub
 #End Region
-#Region "AboutToolStripMenuItem1_Click"
-    Private Sub AboutToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem1.Click
+#Region "AboutToolStripMenuItem_Click"
+    Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
         frmAbout.Show()
     End Sub
 #End Region
-#Region "AboutToolStripMenuItem_Click"
-    Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
+#Region "ContentsToolStripMenuItem_Click"
+    Private Sub ContentsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContentsToolStripMenuItem.Click
         Try
             Dim strmHelpFilePath As String = Application.StartupPath + "\" + ResrcF.GetString("resNameofHelpFile", objculture)
             Help.ShowHelp(Me, strmHelpFilePath, "")

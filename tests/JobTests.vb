@@ -149,7 +149,7 @@ Public Class JobTests
         WriteRecorder(viewer)
         Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
 
-        Run(form, "AboutToolStripMenuItem_Click", form.AboutToolStripMenuItem, EventArgs.Empty)
+        Run(form, "ContentsToolStripMenuItem_Click", form.ContentsToolStripMenuItem, EventArgs.Empty)
 
         Assert.Equal(viewer + " " + Path.Combine(Application.StartupPath, "USBConverter.htm"), Started())
     End Sub
@@ -186,7 +186,7 @@ Public Class JobTests
     Public Sub AboutShowsTheAboutWindow()
         Dim form As FrmSetGPIO = Start()
 
-        Run(form, "AboutToolStripMenuItem1_Click", form.AboutToolStripMenuItem1, EventArgs.Empty)
+        Run(form, "AboutToolStripMenuItem_Click", form.AboutToolStripMenuItem, EventArgs.Empty)
 
         Dim about As Form = Application.OpenForms.OfType(Of frmAbout).Single()
         Assert.True(about.Visible)
