@@ -339,10 +339,10 @@ Public Class FrmSetGPIO
                     If bmDeleteFlag Then
                         ' The array has one slot more than the set; only the first HS.Count slots
                         ' are read.
-                        Dim lmStorePortName(HS.Count) As String                                                                         'Incase of entries present in system removed many times then we just check the name entries which are present in xml file and the ports present in  system
-                        HS.CopyTo(lmStorePortName)                                                                                      'If there's any entry present in the xml file but not in the system, then we read it and set it to 0
+                        Dim strmSerials(HS.Count) As String                                                                         'Incase of entries present in system removed many times then we just check the name entries which are present in xml file and the ports present in  system
+                        HS.CopyTo(strmSerials)                                                                                      'If there's any entry present in the xml file but not in the system, then we read it and set it to 0
                         For imVar = 0 To HS.Count - 1
-                            lmSaveToFile.Add(lmStorePortName(imVar))
+                            lmSaveToFile.Add(strmSerials(imVar))
                         Next
                     Else
                         For imVar = 0 To strmFilterList.Count - 1
@@ -361,10 +361,10 @@ Public Class FrmSetGPIO
                         End If
                     Next
                     If bmDeleteFlag Then
-                        Dim lmStorePortName(HS.Count) As String                                                                         'Incase of entries present in system removed many times then we just check the name entries which are present in xml file and the ports present in  system
-                        HS.CopyTo(lmStorePortName)                                                                                      'If there's any entry present in the xml file but not in the system, then we read it and set it to 0
+                        Dim strmSerials(HS.Count) As String                                                                         'Incase of entries present in system removed many times then we just check the name entries which are present in xml file and the ports present in  system
+                        HS.CopyTo(strmSerials)                                                                                      'If there's any entry present in the xml file but not in the system, then we read it and set it to 0
                         For imVar = 0 To HS.Count - 1
-                            lmChangeList.Add(lmStorePortName(imVar).ToString)
+                            lmChangeList.Add(strmSerials(imVar).ToString)
                         Next
                         strmAvailableList.Clear()
                         HS.Clear()
@@ -731,9 +731,9 @@ Public Class FrmSetGPIO
     Public Sub New()
         ' Counting processes by executable name means any other process with the same name also
         ' stops start-up.
-        Dim bmOnlyInstance As Diagnostics.Process = Process.GetCurrentProcess         'this will reterive only 1 instance even if it is executed 15-20 times
-        Dim bmOnlyInstanceCount() As Diagnostics.Process = Process.GetProcessesByName(bmOnlyInstance.ProcessName)
-        If bmOnlyInstanceCount.Count = 1 Then                                          'if its resturn 1 then proceed, anyother count then quite.(incase if transition time wwill also be call less so less problem)
+        Dim CurrentProcess As Diagnostics.Process = Process.GetCurrentProcess         'this will reterive only 1 instance even if it is executed 15-20 times
+        Dim SameNameProcesses() As Diagnostics.Process = Process.GetProcessesByName(CurrentProcess.ProcessName)
+        If SameNameProcesses.Count = 1 Then                                          'if its resturn 1 then proceed, anyother count then quite.(incase if transition time wwill also be call less so less problem)
             InitializeComponent()                                                      'Still if such thing happend then proper message will be dispalyed
         Else
             MsgBox("Software is already running, Please check in System Tray", MsgBoxStyle.Information)
@@ -812,14 +812,14 @@ Public Class FrmSetGPIO
 
             Dim dtbSource As DataTable
             dtbSource = dsSource.Tables("LORVOTRO_USB")
-            Dim smILenghtOfRows As Integer = 0
+            Dim imModeSetting As Integer = 0
             For Each dtrwCurrentRow As DataRow In dtbSource.Rows
                 ' The first column is read by position while WriteXMLData writes "ModeSetting" by
                 ' name, so ModeSetting must stay the first column.
-                smILenghtOfRows = Convert.ToInt32(dtrwCurrentRow.ItemArray(0))
+                imModeSetting = Convert.ToInt32(dtrwCurrentRow.ItemArray(0))
             Next
-            If (smILenghtOfRows < 3) Then
-                Return smILenghtOfRows
+            If (imModeSetting < 3) Then
+                Return imModeSetting
             Else
                 Return -1
             End If

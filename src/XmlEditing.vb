@@ -149,7 +149,7 @@ Module XmlEditing
 
     Public Function ReadXML(ByVal strmFilePath As String) As List(Of FrmSetGPIO.PortData)
         Dim strmDocument As New XmlDocument
-        Dim strmPortName As String = ""
+        Dim strmSerial As String = ""
         Dim imCounter As Byte = 0
         Dim ListPortData As New List(Of FrmSetGPIO.PortData)
 
@@ -163,15 +163,15 @@ Module XmlEditing
 
                 For Each childnode As System.Xml.XmlNode In node.ChildNodes
 
-                    strmPortName = childnode.Name
+                    strmSerial = childnode.Name
                     ' Drops the "GIC_" prefix that XMLValue adds, so "GIC_3" is listed as "3".
-                    strmPortName = strmPortName.Substring(4)
+                    strmSerial = strmSerial.Substring(4)
 
                     ' LastChild is the Port element as written by XMLValue, so this loop visits
                     ' its text and adds one entry per device.
                     For Each subchildnode As System.Xml.XmlNode In childnode.LastChild
 
-                        ListPortData.Add(New FrmSetGPIO.PortData(subchildnode.InnerText, strmPortName))
+                        ListPortData.Add(New FrmSetGPIO.PortData(subchildnode.InnerText, strmSerial))
 
                     Next
 
