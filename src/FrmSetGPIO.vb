@@ -220,7 +220,7 @@ Public Class FrmSetGPIO
     ''' </summary>
     Public Sub UpdateComboBox()                                                             '--Update the name of all available ports in the XML file
         Try
-            Dim lmBusyBehindPorts As New List(Of PortData)
+            Dim lmBusyBehindPorts As List(Of PortData)
             lmBusyBehindPorts = XmlEditing.ReadXML(My.Computer.FileSystem.SpecialDirectories.AllUsersApplicationData + "\RegDevices.xml") ' Read all the entries of the file
             lblSerialNum.Text = ""
             lsmBusyPorts.Clear()
@@ -306,7 +306,7 @@ Public Class FrmSetGPIO
     ''' </summary>
     Public Sub UpdateXML(ByVal strmXMLFilePath As String)           'We will read the xml file and updtae the entries i.e. If any examle com17_x is present in converter and its not available then set xml to 0
         Try
-            Dim lmFilePortData As New List(Of PortData)
+            Dim lmFilePortData As List(Of PortData)
             Dim strmFilterList As New List(Of String)
             Dim strmAvailableList As New List(Of String)
             Dim lmSaveToFile As New List(Of String)
@@ -364,7 +364,7 @@ Public Class FrmSetGPIO
                         Dim strmSerials(HS.Count) As String                                                                         'Incase of entries present in system removed many times then we just check the name entries which are present in xml file and the ports present in  system
                         HS.CopyTo(strmSerials)                                                                                      'If there's any entry present in the xml file but not in the system, then we read it and set it to 0
                         For imVar = 0 To HS.Count - 1
-                            lmChangeList.Add(strmSerials(imVar).ToString)
+                            lmChangeList.Add(strmSerials(imVar))
                         Next
                         strmAvailableList.Clear()
                         HS.Clear()

@@ -48,7 +48,7 @@ Module XmlEditing
                 ' since FirstChild of a missing node throws.
                 Return Nothing
             End Try
-            Return lstXMLValues(0).ToString()
+            Return lstXMLValues(0)
         End Get
 
         Set(ByVal uimNodeValue As String)
@@ -92,12 +92,11 @@ Module XmlEditing
 
                         imIsXMLLoaded = 2  ' Xml document is loaded 
 
-                        Dim strmListNode As XmlElement = strmDocument.DocumentElement
                         ' If this device has no node, the Nothing result makes the next line
                         ' throw, which routes to the append path below.
                         Dim uimListNode As XmlNode = strmDocument.SelectSingleNode("RegDevice/" & strmNodePath & "/Mode")
 
-                        uimListNode.InnerText = uimNodeValue.ToString
+                        uimListNode.InnerText = uimNodeValue
                         Dim strmNodeNew As XmlElement
                         strmNodeNew = CType(strmDocument.SelectSingleNode("RegDevice/" & strmNodePath & "/Port"), XmlElement)
                         strmNodeNew.InnerText = strmCommPort
@@ -150,7 +149,6 @@ Module XmlEditing
     Public Function ReadXML(ByVal strmFilePath As String) As List(Of FrmSetGPIO.PortData)
         Dim strmDocument As New XmlDocument
         Dim strmSerial As String = ""
-        Dim imCounter As Byte = 0
         Dim ListPortData As New List(Of FrmSetGPIO.PortData)
 
         Try
@@ -204,7 +202,6 @@ Module XmlEditing
                 File.SetAttributes(strmFileName, FileAttributes.Normal)
             End If
             strmDocument.Load(strmFileName)
-            Dim uimGICRoot As XmlElement = strmDocument.DocumentElement
 
             Dim strmNodeNew As XmlElement
             ' A device with no node makes this cast return Nothing and the assignment throw, which
