@@ -47,7 +47,7 @@ Public Class RuleTests
         Dim free As String = Plug(Converter, "B2")
         XmlEditing.XMLValue(RegFile, "A1", held) = "8"
         Dim form As FrmSetGPIO = Start()
-        Dim other As Integer = CP210x_APIs.CreateFile("\\.\" + held, -1073741824, 0, IntPtr.Zero, 3, 128, IntPtr.Zero)
+        Dim other As Integer = CP210x_APIs.CreateFile("\\.\" + held, CP210x_APIs.GENERIC_READ Or CP210x_APIs.GENERIC_WRITE, 0, IntPtr.Zero, CP210x_APIs.OPEN_EXISTING, CP210x_APIs.FILE_ATTRIBUTE_NORMAL, IntPtr.Zero)
         Try
             Run(form, "btnrefresh_Click", form.btnrefresh, EventArgs.Empty)
             Assert.Equal({free, held}, Listed(form.cmbDevice.Items))
